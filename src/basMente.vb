@@ -18,6 +18,10 @@ Module basMente
     Public Const GC_MSG_TITLE = "公共工事土量調査入力システム(メンテナンス)"
     Public Const GC_ERRORMSG_DBACCESS = "データベースに接続できません。"
 
+    ' pPutErrMsg の表示種別
+    Public Const VAL0 As Short = 0
+    Public Const VAL3 As Short = 3
+
     Public gstrDBName As String
     Public gstrdbFName As String  'システムアクセス用データベース名フルパス
     Public gstrLogFName As String
