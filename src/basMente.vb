@@ -1184,7 +1184,7 @@ L0:
         strSQL = "SELECT MAX(Ｎｏ) FROM テーブル一覧"
         View = gclsDB.ExecuteScalar(strSQL)
         If IsDBNull(View) Then
-            Return 1
+            intNo = 1
         Else
             ' View is an Object, so the +1 is late-bound, e.g. a maximum of 12 gives No 13.
             View = View + 1

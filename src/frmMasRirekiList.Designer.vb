@@ -87,6 +87,7 @@ Me.lblTitleback.TextAlign = System.Drawing.ContentAlignment.TopCenter
 '
 'GridView
 '
+Me.GridView.AllowUserToAddRows = False
 Me.GridView.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
 Me.GridView.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.Column1, Me.Column2, Me.Column3, Me.Column4})
 Me.GridView.Location = New System.Drawing.Point(9, 53)
