@@ -62,11 +62,11 @@ Namespace Global.System.Data.OleDb
 
         ''' <summary>Tables: the user tables (TABLE_NAME). Columns: the columns of restriction 2 (COLUMN_NAME).</summary>
         Public Function GetOleDbSchemaTable(ByVal schema As Guid, ByVal restrictions As Object()) As DataTable
-            Dim cmd As New OleDbCommand("", Me)
+            Dim cmd As OleDbCommand
             If schema = OleDbSchemaGuid.Tables Then
-                cmd.CommandText = "SELECT name AS TABLE_NAME FROM sqlite_master WHERE type = 'table' AND name NOT LIKE 'sqlite%' ORDER BY name"
+                cmd = New OleDbCommand("SELECT name AS TABLE_NAME FROM sqlite_master WHERE type = 'table' AND name NOT LIKE 'sqlite%' ORDER BY name", Me)
             Else
-                cmd.CommandText = "SELECT name AS COLUMN_NAME FROM pragma_table_info(@table) ORDER BY cid"
+                cmd = New OleDbCommand("SELECT name AS COLUMN_NAME FROM pragma_table_info(@table) ORDER BY cid", Me)
                 cmd.Sqlite.Parameters.AddWithValue("@table", restrictions(2))
             End If
             Dim dt As New DataTable
@@ -124,15 +124,6 @@ Namespace Global.System.Data.OleDb
         Public Sub New(ByVal strSQL As String, ByVal cn As OleDbConnection, Optional ByVal tr As OleDbTransaction = Nothing)
             Sqlite = New SqliteCommand(strSQL, cn.Sqlite)
         End Sub
-
-        Public Property CommandText() As String
-            Get
-                Return Sqlite.CommandText
-            End Get
-            Set(ByVal value As String)
-                Sqlite.CommandText = value
-            End Set
-        End Property
 
         Public Function ExecuteNonQuery() As Integer
             Return Sqlite.ExecuteNonQuery()
