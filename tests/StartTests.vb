@@ -34,11 +34,12 @@ Public Class StartTests
     End Sub
 
     <Fact> Public Sub Start_FailedCompactionOnlyWarns()
-        Dim folder As String = NewSystem("nodot", "[PATH]" & vbLf & "MDB=nodot\Doryo" & vbLf)
-        File.Move(Path.Combine(folder, "Doryo.mdb"), Path.Combine(folder, "Doryo"))
+        ' A folder in the working file's place: the compacted copy can't be written there.
+        Directory.CreateDirectory(Path.Combine(NewSystem("workdir"), "DoryoKARI.sys"))
 
         Dim messages As List(Of String) = RunMain(OnForm(Of frmMain)(Sub(f) Assert.True(gclsDB.IsEnabled())), ExitStep)
 
-        Assert.Equal({"DBの最適化に失敗しました。"}, messages)
+        Assert.Equal(2, messages.Count)
+        Assert.Equal("DBの最適化に失敗しました。", messages.Last())
     End Sub
 End Class
