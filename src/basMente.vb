@@ -973,10 +973,10 @@ L2:
         ' -1, which raises an error and ends in L0.
         strWDB = Microsoft.VisualBasic.Left(rstrFileName, intPos - 1) & "KARI" & ".sys"
 
-        boolet = (pFileExistsCheck(strWDB))
+        boolet = (pFileExistsCheck(strWDB) And pFileExistsCheck(rstrFileName))
 
         ' Jet compaction will not write over an existing file, so a working file left from an
-        ' earlier run is removed first.
+        ' earlier run is removed first, unless the database is missing and it is the only copy.
         If boolet = True Then
             boolet = (pFileDel(strWDB))
 
@@ -1021,7 +1021,8 @@ L2:
 L0:
 
         '作業用DB削除
-        boolet = pFileExistsCheck(strWDB)
+        ' Once the database is deleted and the copy back fails, the working file is the only copy and stays.
+        boolet = pFileExistsCheck(strWDB) And pFileExistsCheck(rstrFileName)
 
         If boolet = True Then
             boolet = pFileDel(strWDB)

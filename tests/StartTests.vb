@@ -27,10 +27,13 @@ Public Class StartTests
         NewSystem("nokey", "[PATH]" & vbLf & "MENTE_LOG=nokey\Mente.log" & vbLf)
         Assert.Equal({"データベース名が取得できません。"}, RunMain())
 
-        NewSystem("missing", "[PATH]" & vbLf & "MDB=missing\Nothing.mdb" & vbLf)
+        ' A working file left beside a missing database is its only copy, and stays.
+        Dim kari As String = Path.Combine(NewSystem("missing", "[PATH]" & vbLf & "MDB=missing\Nothing.mdb" & vbLf), "NothingKARI.sys")
+        File.WriteAllText(kari, "the only copy")
         Dim messages As List(Of String) = RunMain()
         Assert.Equal("DBの最適化に失敗しました。", messages(messages.Count - 2))
         Assert.Equal(GC_ERRORMSG_DBACCESS, messages.Last())
+        Assert.True(File.Exists(kari))
     End Sub
 
     <Fact> Public Sub Start_FailedCompactionOnlyWarns()
