@@ -358,10 +358,8 @@ L0:
                             If Not IsDBNull(recData(l_i)) Then
                                 strSQL = strSQL & "'" & Replace(CStr(recData(l_i)), "'", "''") & "'" & ","
                             Else
-                                ' Nulls go in as the bare keyword Null. Writing it into recData
-                                ' only changes the in-memory DataTable, which is never saved back.
-                                recData(l_i) = "Null"
-                                strSQL = strSQL & recData(l_i) & ","
+                                ' Nulls go in as the bare keyword Null.
+                                strSQL = strSQL & "Null" & ","
                             End If
                         Next l_i
 
@@ -1207,8 +1205,8 @@ L0:
 
 ErrHandle:
 
-        If gclsDB Is Nothing = False Then
-            gclsDB = Nothing
+        If View Is Nothing = False Then
+            View = Nothing
         End If
         rstrMsg = Err.Description
 

@@ -11,6 +11,7 @@ Public Class ImportTests
             "INSERT INTO DC_SURVEY_RANK VALUES ('01', 'O''Brien'), ('02', NULL);" &
             "CREATE TABLE HD_ADDRESS_CODE_MASTER (CODE TEXT(20), NAME TEXT(100), RIREKI TEXT(255));" &
             "INSERT INTO HD_ADDRESS_CODE_MASTER VALUES ('13101', '千代田区', '2026');" &
+            "CREATE TABLE HD_STATE_CODE (CODE INTEGER, NAME TEXT(100)); INSERT INTO HD_STATE_CODE VALUES (1, '一'), (NULL, '未定');" &
             "CREATE TABLE OTHER (X TEXT);")
 
         Dim messages As List(Of String) = RunMain(ImportSteps(file).Concat({ExitStep}).ToArray())
@@ -18,12 +19,14 @@ Public Class ImportTests
         Assert.Equal({"コードデータは正常に取り込まれました。"}, messages)
         Assert.Equal({"01|O'Brien", "02|"}, Rows(db, "SELECT * FROM DC_SURVEY_RANK ORDER BY CODE"))
         Assert.Equal({"13101|千代田区|2026"}, Rows(db, "SELECT * FROM HD_ADDRESS_CODE_MASTER"))
+        Assert.Equal({"|未定", "1|一"}, Rows(db, "SELECT * FROM HD_STATE_CODE ORDER BY CODE"))
         Dim history As List(Of String) = Rows(db, "SELECT * FROM DC_MASTER_IMPORT_HISTORY ORDER BY VERSION")
         Assert.Equal("1|-|初期コードデータ|-", history(0))
         Assert.Matches("^2\|2026/02/01\|code\.sys\|20\d{12}$", history(1))
         Assert.Equal({"1|DC_MASTER_IMPORT_HISTORY|コードデータ取り込み履歴"}, Rows(db, "SELECT * FROM テーブル一覧"))
         Dim log As String() = IO.File.ReadAllLines(Path.Combine(folder, "Mente.log"))
-        Assert.Equal({" DC_SURVEY_RANK  成功", " HD_ADDRESS_CODE_MASTER  成功", " OTHER  失敗", " 成功数 : 2", " 失敗数 : 1"}, log.Skip(1).Take(5))
+        Assert.Equal({" DC_SURVEY_RANK  成功", " HD_ADDRESS_CODE_MASTER  成功", " HD_STATE_CODE  成功", " OTHER  失敗", " 成功数 : 3", " 失敗数 : 1"},
+                     log.Skip(1).Take(6))
         Assert.StartsWith("====== コードデータの入れ換え正常終了", log.Last())
     End Sub
 
