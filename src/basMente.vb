@@ -552,9 +552,7 @@ L1:
             Return GC_FAIL
         End If
 
-        strTmp = Dir(strFolder, FileAttribute.Normal)
-
-        If Len(strTmp) = 0 Then
+        If Not System.IO.Directory.Exists(strFolder) Then
             strMsg = "パス'" & strFolder & "'が正しくありません。" & vbCrLf & "パス名を確認して下さい。"
             intRet = pPutErrMsg(strMsg, MsgBoxStyle.OkOnly, GC_MSG_TITLE, varNull)
             Return GC_FAIL

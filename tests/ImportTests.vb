@@ -34,11 +34,15 @@ Public Class ImportTests
         Dim folder As String = NewSystem("paths")
         Dim notDb As String = Path.Combine(folder, "text.sys")
         File.WriteAllText(notDb, "not a database")
+        ' An empty folder is a valid one: only the file is missing.
+        Dim empty As String = Directory.CreateDirectory(Path.Combine(folder, "empty")).FullName
+        Dim noDir As String = Typed(Path.Combine(folder, "nodir")) & "\"
 
         Dim messages As List(Of String) = RunMain(
             OnForm(Of frmMain)(Sub(f) f.cmdImpMaster.PerformClick()),
             OnForm(Of frmImpMaster)(Sub(f)
-                                        For Each name As String In {"  ", "code.sys", Typed(Path.Combine(folder, "none.sys")), Typed(notDb)}
+                                        For Each name As String In {"  ", "code.sys", noDir & "code.sys", Typed(Path.Combine(empty, "code.sys")),
+                                                                      Typed(Path.Combine(folder, "none.sys")), Typed(notDb)}
                                             f.txtFName.Text = name
                                             f.cmdKakutei.PerformClick()
                                         Next
@@ -48,6 +52,8 @@ Public Class ImportTests
             ExitStep)
 
         Assert.Equal({"ファイル名を指定してください｡", "ディレクトリを指定してください｡",
+                      "パス'" & noDir & "'が正しくありません。" & vbCrLf & "パス名を確認して下さい。",
+                      "'" & Typed(Path.Combine(empty, "code.sys")) & "'は存在しません。",
                       "'" & Typed(Path.Combine(folder, "none.sys")) & "'は存在しません。", "データベースに接続できません。"}, messages)
         Assert.Empty(Rows(Path.Combine(folder, "Doryo.mdb"), "SELECT * FROM sqlite_master WHERE name = 'DC_MASTER_IMPORT_HISTORY'"))
     End Sub
