@@ -102,4 +102,17 @@ Public Class ImportTests
         Assert.Equal({"S|old"}, Rows(db, "SELECT * FROM SOSHIKI_SAIBUNRUI"))
         Assert.Equal({"1"}, Rows(db, "SELECT VERSION FROM DC_MASTER_IMPORT_HISTORY"))
     End Sub
+
+    <Fact> Public Sub Import_AFailedTableListRowRollsBackTheHistoryTableAndKeepsTheDatabase()
+        Dim folder As String = NewSystem("nolist")
+        Dim db As String = Path.Combine(folder, "Doryo.mdb")
+        Exec(db, "DROP TABLE テーブル一覧;")
+        Dim file As String = CodeFile(folder, "code.sys", 2, MC_RANK)
+
+        Dim messages As List(Of String) = RunMain(ImportSteps(file).Concat(
+            {OnForm(Of frmImpMaster)(Sub(f) f.cmdExit.PerformClick()), ExitStep}).ToArray())
+
+        Assert.StartsWith("'テーブル一覧'テーブル更新時にエラーが発生しました。", messages.Single())
+        Assert.Empty(Rows(db, "SELECT * FROM sqlite_master WHERE name = 'DC_MASTER_IMPORT_HISTORY'"))
+    End Sub
 End Class
