@@ -102,7 +102,6 @@ Friend Class frmMasRirekiList
             ' query's VERSION DESC order.
             GridView.RowCount = rsData.Rows.Count
         Catch ex As Exception
-            GridView.RowCount = rsData.Rows.Count
             GoTo ERROR_PROC
         End Try
 
