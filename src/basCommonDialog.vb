@@ -68,8 +68,8 @@ Module basCommonDialog
 	
 	' Convenience constants to define the OFS_FILE_OPEN_FLAGS and OFS_FILE_SAVE_FLAGS, which are used when calling the GetOpenFileName
 	' and GetSaveFileName API functions.
-	Public Const OFS_FILE_OPEN_FLAGS As Boolean = True
-	Public Const OFS_FILE_SAVE_FLAGS As Boolean = True
+	Public Const OFS_FILE_OPEN_FLAGS As Integer = OFN_EXPLORER Or OFN_ALLOWMULTISELECT Or OFN_FILEMUSTEXIST Or OFN_HIDEREADONLY
+	Public Const OFS_FILE_SAVE_FLAGS As Integer = OFN_EXPLORER Or OFN_OVERWRITEPROMPT Or OFN_HIDEREADONLY
 	
 	' Structure used by the ChooseFont API call.
 	Public Structure CHOOSEFONT
@@ -139,6 +139,9 @@ Module basCommonDialog
 	' The GetDC function retrieves a handle to a display device context (DC) for the client area of a specified window or
 	' for the entire screen. Use the returned handle in subsequent GDI functions to draw in the DC.
 	Public Declare Function GetDC Lib "user32" (ByVal hWnd As Integer) As Integer
+	
+	' The ReleaseDC function releases a device context that GetDC retrieved.
+	Public Declare Function ReleaseDC Lib "user32" (ByVal hWnd As Integer, ByVal hdc As Integer) As Integer
 	
 	' The GetDeviceCaps function retrieves device-specific information about a specified device.
 	Public Declare Function GetDeviceCaps Lib "gdi32" (ByVal hdc As Integer, ByVal nIndex As Integer) As Integer
@@ -266,7 +269,7 @@ Module basCommonDialog
 		Else
 			' Pads the given name with nulls so the dialog has room to write the chosen path back
 			' into the same buffer.
-			ofn.sFile = strFileName & New String(Chr(0), 256 - VBStrings.LenB(strFileName))
+			ofn.sFile = strFileName & New String(Chr(0), 256 - Len(strFileName))
 		End If
 		' The dialog writes at most this many characters into sFile, so the value must not exceed
 		' the buffer length set above.
@@ -295,7 +298,8 @@ Module basCommonDialog
 				ofn.flags = OFS_FILE_OPEN_FLAGS
 				ofn.flags = OFS_FILE_OPEN_FLAGS
 			Else
-				ofn.flags = OFS_FILE_OPEN_FLAGS
+				ofn.flags = OFS_FILE_OPEN_FLAGS Or OFN_ENABLEHOOK
+				ofn.fnHook = FARPROC(Marshal.GetFunctionPointerForDelegate(m_HookProc).ToInt32())
 			End If
 			
 			' Make the call that calls back and retrieves the filename(s)
@@ -322,8 +326,8 @@ Module basCommonDialog
 			GetMultiSelectFileName = Left(OFN.sFile, InStr(OFN.sFile, Chr(0)) - 1) ' Only 1 file name returned so
 			Exit Function ' exit
 		End If
-		strFileRoot = Left(OFN.sFile, OFN.nFileOffset - 2) ' 2 is to remove the trailing null byte
-		lOffset = OFN.nFileOffset ' Get the file offset to the first selected file name
+		strFileRoot = Left(OFN.sFile, OFN.nFileOffset - 1) ' 1 is to remove the trailing null byte
+		lOffset = OFN.nFileOffset + 1 ' Get the file offset to the first selected file name (nFileOffset counts from 0)
 		strPath = ""
 		Do 
 			' InStr is 1-based and returns the position of the null that ends the current name.
@@ -343,7 +347,6 @@ Module basCommonDialog
 	' ********************* Makes call to the common dialog API used to get/set file names *********************
 	Public Function ShowSaveFileDlg(ByRef lnghWnd As Integer, ByRef strFilter As String, ByRef strDefDir As String, Optional ByRef strFileName As String = "", Optional ByRef strDialogTitle As String = "", Optional ByRef blHook As Boolean = False, Optional ByRef blPreview As Boolean = False) As String
 		Dim ofn As OPENFILENAME
-		strDefDir = ""
 		ofn = New OPENFILENAME
 		ofn.nStructSize = Len(ofn)
 		ofn.hwndOwner = lnghWnd ' hWnd of the owner window
@@ -352,7 +355,7 @@ Module basCommonDialog
 		If strFileName = "" Then
 			ofn.sFile = New String(Chr(0), 256) ' A long string for the return path/file name
 		Else
-			ofn.sFile = strFileName & New String(Chr(0), 256 - VBStrings.LenB(strFileName))
+			ofn.sFile = strFileName & New String(Chr(0), 256 - Len(strFileName))
 		End If
 		ofn.nMaxFile = 256 ' Set this value to the max length or processes will overwrite other memory
 		ofn.sDefFileExt = "bmp" & Chr(0) & Chr(0)
@@ -374,7 +377,8 @@ Module basCommonDialog
 			If Not blHook Then
 				ofn.flags = OFS_FILE_SAVE_FLAGS
 			Else
-				ofn.flags = OFS_FILE_SAVE_FLAGS
+				ofn.flags = OFS_FILE_SAVE_FLAGS Or OFN_ENABLEHOOK
+				ofn.fnHook = FARPROC(Marshal.GetFunctionPointerForDelegate(m_HookProc).ToInt32())
 			End If
 			
 			' Make the call that calls back and retrieves the filename(s)
@@ -386,6 +390,10 @@ Module basCommonDialog
 		End If
 		
 	End Function
+	
+	' The hook as a delegate, held here so it lives as long as a dialog may call it.
+	Private Delegate Function OFNHookProcDelegate(ByVal hWnd As Integer, ByVal uMsg As Integer, ByVal wParam As Integer, ByVal lParam As Integer) As Integer
+	Private m_HookProc As OFNHookProcDelegate = AddressOf OFNHookProc
 	
 	Private Function FARPROC(ByRef pfn As Integer) As Integer
 		FARPROC = pfn
@@ -427,6 +435,7 @@ Module basCommonDialog
 							' HORZRES and VERTRES return the screen width and height in pixels.
 							horznum = GetDeviceCaps(wdc, HORZRES)
 							vernum = GetDeviceCaps(wdc, VERTRES)
+							ReleaseDC(GetDesktopWindow(), wdc)
 							
 							' For example, a 1920 x 1080 screen and a 600 x 400 dialog give xpos
 							' (1920 - 600) \ 2 = 660 and ypos (1080 - 400) \ 2 = 340.
