@@ -61,10 +61,14 @@ L0:
         Return GC_FAIL
     End Function
 
+    ''' <summary>The rows of strSQL, or Nothing when the query fails.</summary>
     Public Function GetDataTable(ByVal strSQL As String) As DataTable
+        On Error GoTo L0
         Dim dt As New DataTable
         Call New OleDbDataAdapter(New OleDbCommand(strSQL, mConn, mPending())).Fill(dt)
         Return dt
+L0:
+        Return Nothing
     End Function
 
     Public Sub DataReader(ByVal strSQL As String, ByRef rs As OleDbDataReader)
