@@ -19,8 +19,8 @@ Module basMente
     Public Const GC_ERRORMSG_DBACCESS = "データベースに接続できません。"
 
     ' pPutErrMsg の表示種別
-    Public Const VAL0 As Short = 0
-    Public Const VAL3 As Short = 3
+    Public Const GC_MSGKIND_EXCLAMATION As Short = 0
+    Public Const GC_MSGKIND_CRITICAL As Short = 3
 
     Public gstrDBName As String
     Public gstrdbFName As String  'システムアクセス用データベース名フルパス
@@ -138,14 +138,14 @@ Module basMente
         rIntRetval = pFitDataBase(gstrdbFName)
 
         If rIntRetval <> GC_SUCCESS Then
-            pPutErrMsg("DBの最適化に失敗しました。", 3, GC_MSG_TITLE, varNull)
+            pPutErrMsg("DBの最適化に失敗しました。", GC_MSGKIND_CRITICAL, GC_MSG_TITLE, varNull)
         End If
 
         gclsDB = New DBClass(gstrdbFName)
 
         If gclsDB.IsEnabled() = False Then
             strMsg = GC_ERRORMSG_DBACCESS
-            pPutErrMsg(strMsg, 3, GC_MSG_TITLE, varNull)
+            pPutErrMsg(strMsg, GC_MSGKIND_CRITICAL, GC_MSG_TITLE, varNull)
 
         Else
             ''メンテナンスで使用するテーブル名を控える
@@ -514,7 +514,7 @@ L1:
         strPath = Trim(strPath)
         If Len(strPath) = 0 Then
             strMsg = "ファイル名を指定してください｡"
-            intRet = pPutErrMsg(strMsg, MsgBoxStyle.OkOnly, GC_MSG_TITLE, varNull)
+            intRet = pPutErrMsg(strMsg, GC_MSGKIND_EXCLAMATION, GC_MSG_TITLE, varNull)
             Return GC_FAIL
         End If
 
@@ -542,19 +542,19 @@ L1:
 
         If Len(strFolder) = 0 Then
             strMsg = "ディレクトリを指定してください｡"
-            intRet = pPutErrMsg(strMsg, MsgBoxStyle.OkOnly, GC_MSG_TITLE, varNull)
+            intRet = pPutErrMsg(strMsg, GC_MSGKIND_EXCLAMATION, GC_MSG_TITLE, varNull)
             Return GC_FAIL
         End If
 
         If DriveReadyCheck(strFolder) = False Then
             strMsg = "'" & strPath & "'のドライブが準備できていません。"
-            intRet = pPutErrMsg(strMsg, MsgBoxStyle.OkOnly, GC_MSG_TITLE, varNull)
+            intRet = pPutErrMsg(strMsg, GC_MSGKIND_EXCLAMATION, GC_MSG_TITLE, varNull)
             Return GC_FAIL
         End If
 
         If Not System.IO.Directory.Exists(strFolder) Then
             strMsg = "パス'" & strFolder & "'が正しくありません。" & vbCrLf & "パス名を確認して下さい。"
-            intRet = pPutErrMsg(strMsg, MsgBoxStyle.OkOnly, GC_MSG_TITLE, varNull)
+            intRet = pPutErrMsg(strMsg, GC_MSGKIND_EXCLAMATION, GC_MSG_TITLE, varNull)
             Return GC_FAIL
         End If
 
@@ -565,7 +565,7 @@ L1:
             If (GetAttr(strFolder) And FileAttribute.ReadOnly) = FileAttribute.ReadOnly Then
                 'フォルダが読み取り専用になっている
                 strMsg = "'" & strPath & "'は保存できません。" & vbCrLf & "フォルダが読み取り専用に設定されています。"
-                intRet = pPutErrMsg(strMsg, MsgBoxStyle.OkOnly, GC_MSG_TITLE, varNull)
+                intRet = pPutErrMsg(strMsg, GC_MSGKIND_EXCLAMATION, GC_MSG_TITLE, varNull)
                 Return GC_FAIL
             End If
 
@@ -577,7 +577,7 @@ L1:
                 'ファイル属性チェック
                 If (GetAttr(strFolder & strFName) And FileAttribute.ReadOnly) = FileAttribute.ReadOnly Then
                     strMsg = "'" & strPath & "'は保存できません。" & vbCrLf & "同じ名前のファイルが読み取り専用に設定されています。保存場所、または、ファイル名を変更して下さい。"
-                    intRet = pPutErrMsg(strMsg, MsgBoxStyle.OkOnly, GC_MSG_TITLE, varNull)
+                    intRet = pPutErrMsg(strMsg, GC_MSGKIND_EXCLAMATION, GC_MSG_TITLE, varNull)
                     Return GC_FAIL
                 End If
 
@@ -602,7 +602,7 @@ L1:
             If Len(strTmp) <= 0 Then
                 strMsg = "'" & strPath & "'は存在しません。"
 
-                intRet = pPutErrMsg(strMsg, MsgBoxStyle.OkOnly, GC_MSG_TITLE, varNull)
+                intRet = pPutErrMsg(strMsg, GC_MSGKIND_EXCLAMATION, GC_MSG_TITLE, varNull)
                 ' Returns 0, the GC_FAIL value.
                 Return 0
             End If

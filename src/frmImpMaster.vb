@@ -48,7 +48,7 @@ Friend Class frmImpMaster
 		' No disconnect is needed on this path because the connection never opened.
 		If gdbCode.IsEnabled = False Then
 			msg = "データベースに接続できません。"
-			pPutErrMsg(msg, VAL3, "公共工事土量調査入力システム(メンテナンス)", Nothing)
+			pPutErrMsg(msg, GC_MSGKIND_CRITICAL, "公共工事土量調査入力システム(メンテナンス)", Nothing)
 			
 			Exit Sub
 		End If
@@ -68,7 +68,7 @@ Friend Class frmImpMaster
 			If msg = "" Then
 				msg = "コードデータの取り込みに失敗しました。"
 			End If
-			pPutErrMsg(msg, VAL0, "公共工事土量調査入力システム(メンテナンス)", "")
+			pPutErrMsg(msg, GC_MSGKIND_EXCLAMATION, "公共工事土量調査入力システム(メンテナンス)", "")
 			
 			GoTo cmdKakutei_Exit
 		End If
