@@ -309,10 +309,10 @@ L0:
                             ' mChkExistField returns GC_SUCCESS (-1) when the column is found, so
                             ' any other value means RIREKI is missing and is added before the rows
                             ' are copied. If the add fails, the whole import is rolled back.
-                            If rIntRet <> -1 Then
+                            If rIntRet <> GC_SUCCESS Then
 
                                 rIntRet = mAlterTable(gclsDB, rstrTbl, MC_FIELD, MC_FIELD_TYPE)
-                                If rIntRet <> -1 Then
+                                If rIntRet <> GC_SUCCESS Then
                                     GoTo L1
                                 End If
                             End If
@@ -603,8 +603,7 @@ L1:
                 strMsg = "'" & strPath & "'は存在しません。"
 
                 intRet = pPutErrMsg(strMsg, GC_MSGKIND_EXCLAMATION, GC_MSG_TITLE, varNull)
-                ' Returns 0, the GC_FAIL value.
-                Return 0
+                Return GC_FAIL
             End If
 
         End If
@@ -678,7 +677,7 @@ NG:
     ''' Checks the distributed file before import. It reads its version and creates the history
     ''' table on first use. It refuses a version that is already recorded or lower than one
     ''' recorded, and it requires at least one code table. Returns GC_SUCCESS with version and date,
-    ''' or 0 with a message.
+    ''' or GC_FAIL with a message.
     ''' </summary>
     Public Function pCheckGetFile(ByRef rstrMsg As String _
                                 , ByRef rstrVersion As String _
@@ -837,7 +836,7 @@ NG:
         rstrPDate = strPDate
 
         Return GC_SUCCESS
-' L4 rolls back and then falls through to L2, which clears the outputs and returns 0.
+' L4 rolls back and then falls through to L2, which clears the outputs and returns GC_FAIL.
 L4:
         tr.Rollback()
 L2:
@@ -845,7 +844,7 @@ L2:
         rstrMsg = rstrMsgWork
         rstrVersion = ""
         rstrPDate = ""
-        Return 0
+        Return GC_FAIL
     End Function
 
     Public Function pChkExistTable(ByRef objDb As DBClass, ByRef rstrTable As String) As Short
@@ -872,7 +871,7 @@ L2:
                 End If
             End If
         Next
-        Return 0
+        Return GC_FAIL
     End Function
 
     Private Function mCreateTable(ByRef strSQL As String) As Short
@@ -950,7 +949,7 @@ L2:
 
     ''' <summary>
     ''' Compacts into a working file, deletes the original and copies the working file back. Returns
-    ''' GC_SUCCESS or 0.
+    ''' GC_SUCCESS or GC_FAIL.
     ''' </summary>
     Public Function pFitDataBase(ByRef rstrFileName As String) As Short
 
@@ -1024,7 +1023,7 @@ L0:
             boolet = pFileDel(strWDB)
         End If
 
-        Return 0
+        Return GC_FAIL
     End Function
 
     '******************************************************************************* 

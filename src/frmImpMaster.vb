@@ -33,10 +33,10 @@ Friend Class frmImpMaster
 		Dim FileName As String = ""
 		Folder = ""
 		
-		' pChkFile returns -1 when the name is usable; any other value ends the click here with no
+		' pChkFile returns GC_SUCCESS when the name is usable; any other value ends the click here with no
 		' further message.
 		r = pChkFile(txtFName.Text, 1)
-		If r = -1 Then
+		If r = GC_SUCCESS Then
 			path = txtFName.Text
 		Else
 			Exit Sub
@@ -55,10 +55,9 @@ Friend Class frmImpMaster
 		
 		'機能       : 取り込みファイル名等チェック
 		r = pCheckGetFile(msg, FileName, Folder)
-		' pCheckGetFile returns -1 on success, while pCodeTranspose signals failure with 0.
-		If r = -1 Then
+		If r = GC_SUCCESS Then
 			r = pCodeTranspose(path, FileName, Folder)
-			If r = 0 Then
+			If r = GC_FAIL Then
 				MsgBox("コードデータの取り込みに失敗しました。", MsgBoxStyle.Exclamation, "公共工事土量調査入力システム(メンテナンス)")
 				
 				GoTo cmdKakutei_Exit

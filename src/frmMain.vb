@@ -37,7 +37,7 @@ Friend Class frmMain
 		Dim retCode As Integer
 		
 		'クローズボタンを無効にする
-		retCode = Remove_SysMenu(Me.Handle.ToInt32, &HF060)
+		retCode = Remove_SysMenu(Me.Handle.ToInt32, SC_CLOSE)
 		
 	End Sub
 

@@ -26,7 +26,7 @@ Friend Class frmMasRirekiList
 		Dim intRtn As Integer
 
 		'フォームのとじるボタンの使用の可不可
-		intRtn = basMente.Remove_SysMenu(Me.Handle.ToInt32, &HF060)
+		intRtn = basMente.Remove_SysMenu(Me.Handle.ToInt32, SC_CLOSE)
 
 		'一覧を表示する
 		intRtn = mGetDBData()
@@ -82,8 +82,8 @@ Friend Class frmMasRirekiList
 
 		'マスタ用テーブルの存在チェック
 		'テーブルが存在しない場合は処理を終了
-		If (basMente.pChkExistTable(basMente.gclsDB, "DC_MASTER_IMPORT_HISTORY") <> -1) Then
-			' Any result other than -1 is taken as a missing table, so the grid is left empty and
+		If (basMente.pChkExistTable(basMente.gclsDB, "DC_MASTER_IMPORT_HISTORY") <> GC_SUCCESS) Then
+			' Any result other than GC_SUCCESS is taken as a missing table, so the grid is left empty and
 			' the function returns without an error.
 			GridView.RowCount = 0
 			Exit Function
