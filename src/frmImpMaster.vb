@@ -29,9 +29,9 @@ Friend Class frmImpMaster
 		Dim r As Integer
 		Dim path As String
 		Dim msg As String = ""
-		Dim Folder As String
-		Dim FileName As String = ""
-		Folder = ""
+		Dim PublicDate As String
+		Dim Version As String = ""
+		PublicDate = ""
 		
 		' pChkFile returns GC_SUCCESS when the name is usable; any other value ends the click here with no
 		' further message.
@@ -54,9 +54,9 @@ Friend Class frmImpMaster
 		End If
 		
 		'機能       : 取り込みファイル名等チェック
-		r = pCheckGetFile(msg, FileName, Folder)
+		r = pCheckGetFile(msg, Version, PublicDate)
 		If r = GC_SUCCESS Then
-			r = pCodeTranspose(path, FileName, Folder)
+			r = pCodeTranspose(path, Version, PublicDate)
 			If r = GC_FAIL Then
 				MsgBox("コードデータの取り込みに失敗しました。", MsgBoxStyle.Exclamation, "公共工事土量調査入力システム(メンテナンス)")
 				
@@ -105,15 +105,15 @@ cmdKakutei_Exit:
 	Private Sub cmdSansyou_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdSansyou.Click
 		Dim FileName As String = ""
 		Dim msg As String = ""
-		Dim CMD1 As System.Windows.Forms.OpenFileDialog
-		CMD1 = New System.Windows.Forms.OpenFileDialog
+		Dim dlgOpen As System.Windows.Forms.OpenFileDialog
+		dlgOpen = New System.Windows.Forms.OpenFileDialog
 		
 		Try 
-			CMD1.Filter = "データベースファイル(*.sys)|*.SYS"
+			dlgOpen.Filter = "データベースファイル(*.sys)|*.SYS"
 			
 			' A cancelled dialog leaves FileName empty, so the path already typed is kept.
-			If CMD1.ShowDialog() = Windows.Forms.DialogResult.OK Then
-				FileName = CMD1.FileName
+			If dlgOpen.ShowDialog() = Windows.Forms.DialogResult.OK Then
+				FileName = dlgOpen.FileName
 			End If
 			
 			If FileName <> "" Then
@@ -124,7 +124,7 @@ cmdKakutei_Exit:
 			MsgBox(excep.ToString())
 		Finally 
 			
-			CMD1 = Nothing
+			dlgOpen = Nothing
 		End Try
 	End Sub
 	

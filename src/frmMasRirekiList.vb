@@ -67,6 +67,7 @@ Friend Class frmMasRirekiList
         Dim intRirekiCount As Integer 'テーブルのレコード数
         Dim strVersion As String 'バージョン
         Dim strPublic As String '公開日
+        Dim strFileName As String '取り込みファイル名
 		Dim strTorikomiDate As String '取り込み日
 
 
@@ -120,8 +121,8 @@ Friend Class frmMasRirekiList
             GridView.Item(1, intRec - 1).Value = strPublic
 
             '取り込みファイル名を設定する
-            strPublic = rsData.Rows(intRirekiCount).Item("FILE_NAME")
-            GridView.Item(2, intRec - 1).Value = strPublic
+            strFileName = rsData.Rows(intRirekiCount).Item("FILE_NAME")
+            GridView.Item(2, intRec - 1).Value = strFileName
 
             '取り込み日時を設定する
             strTorikomiDate = rsData.Rows(intRirekiCount).Item("IMPORT_DATE")
