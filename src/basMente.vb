@@ -263,7 +263,7 @@ L0:
         Dim colFaild As New Collection
 
         Dim recData As DataRow
-        Dim retint As Integer
+        Dim intTblIndex As Integer
         Dim l_i As Integer
         Dim intDataIndex As Integer
         Dim intTargetIndex As Integer
@@ -289,8 +289,8 @@ L0:
 
         tblSchemaTbl = gdbCode.GetDbSchemaTable()
 
-        For retint = 0 To tblSchemaTbl.Rows.Count - 1
-            rstrTbl = tblSchemaTbl.Rows(retint)("TABLE_NAME").ToString()
+        For intTblIndex = 0 To tblSchemaTbl.Rows.Count - 1
+            rstrTbl = tblSchemaTbl.Rows(intTblIndex)("TABLE_NAME").ToString()
 
             flgCodeFind = False
 
@@ -397,7 +397,7 @@ L0:
                     pLogWrite(strMsg)
                 End If
             End If
-        Next retint
+        Next intTblIndex
 
         '取り込み履歴レコードの作成
         strSQL = ""
@@ -506,8 +506,8 @@ L1:
         varNull = ""
 
         ''''     Path Name ''''
-        ' 計算時に参照するためtypeByteを宣言します。
-        Dim typeByte As Short
+        ' 計算時に参照するためintPosを宣言します。
+        Dim intPos As Short
         strPath = rstrFName
 
 
@@ -523,14 +523,14 @@ L1:
         ''''********************************''''
         ''''     バックスラッシュを逆方向から検索    ''''
 
-        typeByte = InStrRev(strPath, "\")
-        If typeByte > 0 Then
+        intPos = InStrRev(strPath, "\")
+        If intPos > 0 Then
             '''' バックスラッシュが見つかった時、それより右
             '''' （とバックスラッシュ）がファイル名になります。
-            strFName = Right(strPath, Len(strPath) - typeByte)
+            strFName = Right(strPath, Len(strPath) - intPos)
 
             '''' バックスラッシュより左がフォルダ名になります。
-            strFolder = Left(strPath, typeByte)
+            strFolder = Left(strPath, intPos)
         Else
 
             ' ＝０の時はフォルダが入っていない
@@ -685,7 +685,7 @@ NG:
         Dim rIntRet As Short
         Dim rstrTables() As String
         Dim rstrVer As String, rstrPDt As String
-        Dim intSuccessCnt As Short, rstrSQL As String, rstrMsgWork As String
+        Dim intResult As Short, rstrSQL As String, rstrMsgWork As String
 
         Dim strVer As String
         Dim strPDate As String
@@ -702,7 +702,7 @@ NG:
         strErr = ""
         ReDim rstrTables(0)
 
-        intSuccessCnt = 0
+        intResult = 0
         rstrMsgWork = ""
         rstrSQL = ""
 
@@ -742,21 +742,21 @@ NG:
 
             ' mCreateTable and mInsertTable only build SQL and always return GC_SUCCESS. The
             ' statements are run by the ExecuteNonQuery calls that follow, inside tr.
-            intSuccessCnt = mCreateTable(rstrSQL)
+            intResult = mCreateTable(rstrSQL)
             gclsDB.ExecuteNonQuery(rstrSQL, tr)
 
-            intSuccessCnt = mInsertTable(rstrSQL)
+            intResult = mInsertTable(rstrSQL)
             gclsDB.ExecuteNonQuery(rstrSQL, tr)
 
-            If intSuccessCnt <> GC_SUCCESS Then
+            If intResult <> GC_SUCCESS Then
                 rstrMsgWork = "'DC_MASTER_IMPORT_HISTORY'テーブル作成時にエラーが発生しました。" & vbCrLf & _
                                      "エラー内容：" & strErr
                 GoTo L4
             End If
             '今回取得したコードデータを管理テーブル(テーブル一覧)に更新する
-            intSuccessCnt = mAddTableIchiran(gclsDB, GC_MastTable, "コードデータ取り込み履歴", strErr, tr)
+            intResult = mAddTableIchiran(gclsDB, GC_MastTable, "コードデータ取り込み履歴", strErr, tr)
 
-            If intSuccessCnt <> GC_SUCCESS Then
+            If intResult <> GC_SUCCESS Then
                 rstrMsgWork = "'テーブル一覧'テーブル更新時にエラーが発生しました。" & vbCrLf & _
                               "エラー内容：" & strErr
                 GoTo L4
@@ -814,20 +814,20 @@ NG:
             Rs = Nothing
         End If
 
-        intSuccessCnt = 0
+        intResult = 0
 
         ' At least one code table must exist in the distributed file. The loop stops at the first
         ' one found.
         For rIntRet = 1 To UBound(gstrCodeTable)
 
-            intSuccessCnt = pChkExistTable(gdbCode, gstrCodeTable(rIntRet))
+            intResult = pChkExistTable(gdbCode, gstrCodeTable(rIntRet))
 
-            If intSuccessCnt = GC_SUCCESS Then
+            If intResult = GC_SUCCESS Then
                 Exit For
             End If
         Next
 
-        If intSuccessCnt <> GC_SUCCESS Then
+        If intResult <> GC_SUCCESS Then
             rstrMsgWork = "コードデータを取得できません。"
             GoTo L2
         End If
@@ -955,7 +955,7 @@ L2:
 
         On Error GoTo L0
 
-        Dim boolet As Boolean
+        Dim blnRet As Boolean
         Dim intRetVal1 As Short
         Dim intPos As Integer
 
@@ -968,14 +968,14 @@ L2:
         ' -1, which raises an error and ends in L0.
         strWDB = Microsoft.VisualBasic.Left(rstrFileName, intPos - 1) & "KARI" & ".sys"
 
-        boolet = (pFileExistsCheck(strWDB) And pFileExistsCheck(rstrFileName))
+        blnRet = (pFileExistsCheck(strWDB) And pFileExistsCheck(rstrFileName))
 
         ' Jet compaction will not write over an existing file, so a working file left from an
         ' earlier run is removed first, unless the database is missing and it is the only copy.
-        If boolet = True Then
-            boolet = (pFileDel(strWDB))
+        If blnRet = True Then
+            blnRet = (pFileDel(strWDB))
 
-            If boolet = False Then
+            If blnRet = False Then
                 GoTo L0
             End If
         End If
@@ -986,25 +986,25 @@ L2:
 
         '元の項目からバックアップ
 
-        boolet = (pFileExistsCheck(rstrFileName))
+        blnRet = (pFileExistsCheck(rstrFileName))
 
-        If boolet = True Then
-            boolet = (pFileDel(rstrFileName))
-            If boolet = False Then
+        If blnRet = True Then
+            blnRet = (pFileDel(rstrFileName))
+            If blnRet = False Then
                 GoTo L0
             End If
         End If
 
-        boolet = (pFileCopy(strWDB, rstrFileName))
+        blnRet = (pFileCopy(strWDB, rstrFileName))
 
-        If boolet = True Then
+        If blnRet = True Then
 
             '作業用DB削除
-            boolet = (pFileExistsCheck(strWDB))
+            blnRet = (pFileExistsCheck(strWDB))
 
-            If boolet = True Then
-                boolet = (pFileDel(strWDB))
-                If boolet = False Then GoTo L0
+            If blnRet = True Then
+                blnRet = (pFileDel(strWDB))
+                If blnRet = False Then GoTo L0
             End If
 
             pFitDataBase = GC_SUCCESS
@@ -1017,10 +1017,10 @@ L0:
 
         '作業用DB削除
         ' Once the database is deleted and the copy back fails, the working file is the only copy and stays.
-        boolet = pFileExistsCheck(strWDB) And pFileExistsCheck(rstrFileName)
+        blnRet = pFileExistsCheck(strWDB) And pFileExistsCheck(rstrFileName)
 
-        If boolet = True Then
-            boolet = pFileDel(strWDB)
+        If blnRet = True Then
+            blnRet = pFileDel(strWDB)
         End If
 
         Return GC_FAIL
@@ -1063,13 +1063,12 @@ L0:
     Public Function pFileCopy(ByRef strFilePath As Object, ByRef strCopyPath As Object) As Boolean
 
         pFileCopy = False
-        Dim Fs, Pat As Object
+        Dim Fs As Object
 
         On Error GoTo L0
 
-        Pat = CreateObject("Scripting.FileSystemObject")
-        Pat.CopyFile(strFilePath, strCopyPath)
-        Pat = Nothing
+        Fs = CreateObject("Scripting.FileSystemObject")
+        Fs.CopyFile(strFilePath, strCopyPath)
         Fs = Nothing
         pFileCopy = True
 
@@ -1077,7 +1076,6 @@ L0:
 
 L0:
         Fs = Nothing
-        Pat = Nothing
         Exit Function
     End Function
 
@@ -1093,14 +1091,13 @@ L0:
 
         pFileDel = False
 
-        Dim Fs, Pat As Object
+        Dim Fs As Object
 
         On Error GoTo L0
 
-        Pat = CreateObject("Scripting.FileSystemObject")
-        Pat.DeleteFile(strFilePath)
+        Fs = CreateObject("Scripting.FileSystemObject")
+        Fs.DeleteFile(strFilePath)
 
-        Pat = Nothing
         Fs = Nothing
         pFileDel = True
 
@@ -1108,7 +1105,6 @@ L0:
 
 L0:
         Fs = Nothing
-        Pat = Nothing
         Exit Function
 
     End Function
@@ -1174,17 +1170,17 @@ L0:
 
         Dim intNo As Integer
         Dim strSQL As String
-        Dim View As Object
+        Dim varMaxNo As Object
         On Error GoTo ErrHandle
 
         strSQL = "SELECT MAX(Ｎｏ) FROM テーブル一覧"
-        View = gclsDB.ExecuteScalar(strSQL)
-        If IsDBNull(View) Then
+        varMaxNo = gclsDB.ExecuteScalar(strSQL)
+        If IsDBNull(varMaxNo) Then
             intNo = 1
         Else
-            ' View is an Object, so the +1 is late-bound, e.g. a maximum of 12 gives No 13.
-            View = View + 1
-            intNo = CInt(View)
+            ' varMaxNo is an Object, so the +1 is late-bound, e.g. a maximum of 12 gives No 13.
+            varMaxNo = varMaxNo + 1
+            intNo = CInt(varMaxNo)
         End If
 
 
@@ -1202,8 +1198,8 @@ L0:
 
 ErrHandle:
 
-        If View Is Nothing = False Then
-            View = Nothing
+        If varMaxNo Is Nothing = False Then
+            varMaxNo = Nothing
         End If
         rstrMsg = Err.Description
 
