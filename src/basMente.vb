@@ -257,8 +257,6 @@ L0:
         On Error GoTo L1
         Dim flgCodeFind As Boolean
 
-        Dim da As System.Data.OleDb.OleDbDataAdapter
-
         Dim colSuccess As New Collection
         Dim colFaild As New Collection
 
@@ -278,8 +276,6 @@ L0:
 
 
         Dim tr As System.Data.OleDb.OleDbTransaction = Nothing
-
-        da = New System.Data.OleDb.OleDbDataAdapter
 
         'ログファイル書き込み
         strMsg = "------ コードデータの入れ換え開始 " & VB.Now & " ------"
@@ -489,18 +485,15 @@ L1:
     Public Function pChkFile(ByRef rstrFName As String _
                         , ByRef rintReadOnly As Short) As Integer
 
-        Dim intStart As Short
         Dim intRet As Short
 
         Dim strPath As String
         Dim strFName As String
-        Dim strDrive As String
         Dim strFolder As String
         Dim strMsg As String
         Dim strTmp As String
         Dim varNull As Object
 
-        strDrive = ""
         strFolder = ""
         strFName = ""
         varNull = ""
@@ -683,8 +676,6 @@ NG:
                                 , ByRef rstrVersion As String _
                                 , ByRef rstrPDate As String) As Short
         Dim rIntRet As Short
-        Dim rstrTables() As String
-        Dim rstrVer As String, rstrPDt As String
         Dim intResult As Short, rstrSQL As String, rstrMsgWork As String
 
         Dim strVer As String
@@ -700,7 +691,6 @@ NG:
         strVer = ""
         strPDate = ""
         strErr = ""
-        ReDim rstrTables(0)
 
         intResult = 0
         rstrMsgWork = ""
@@ -709,8 +699,6 @@ NG:
         rstrMsg = ""
         rstrVersion = ""
         rstrPDate = ""
-
-        rstrVer = ""
 
         rIntRet = pChkExistTable(gdbCode, MC_VersionTable)
 

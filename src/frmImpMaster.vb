@@ -145,6 +145,6 @@ cmdKakutei_Exit:
 		Dim retcode As Integer
 		
 		'システムメニュー（閉じるボタン）を無効にするにする
-		retcode = Remove_SysMenu(CInt(Me.Handle.ToInt32), SC_CLOSE)
+		retcode = Remove_SysMenu(Me.Handle.ToInt32, SC_CLOSE)
 	End Sub
 End Class

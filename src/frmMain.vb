@@ -6,9 +6,6 @@ Friend Class frmMain
 	Private Sub cmdExit_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdExit.Click
 		
 		Dim pvRetCde As Short
-		Dim pvParam As Object
-		
-		pvParam = Nothing
 		
 		'ログファイルクローズ
 		pvRetCde = pLogFileClose()

@@ -34,22 +34,18 @@ Friend Class frmMasRirekiList
 	End Sub
 
     ''' <summary>
-    ''' Only a user-initiated close shows the main menu again; Cancel is written back unchanged, so
-    ''' no close is refused here.
+    ''' Only a user-initiated close shows the main menu again; no close is refused here.
     ''' </summary>
     Private Sub frmMasRirekiList_FormClosing(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         '関数名     : Form_Unload
         '機能       : 終了処理
-        Dim Cancel As Boolean = eventArgs.Cancel
-        Dim UnloadMode As System.Windows.Forms.CloseReason = eventArgs.CloseReason
-        Select Case UnloadMode
+        Select Case eventArgs.CloseReason
             Case System.Windows.Forms.CloseReason.UserClosing
                 '通常終了
                 'ユーザーは'x'ボタンをクリックしました。
                 Call frmMain.Show()
             Case Else
         End Select
-        eventArgs.Cancel = Cancel
 
     End Sub
 
@@ -129,8 +125,6 @@ Friend Class frmMasRirekiList
             ' "-" marks a row without an import time and is shown as stored.
             If strTorikomiDate <> "-" Then
                 strTorikomiDate = Mid(strTorikomiDate, 1, 4) & "/" & Mid(strTorikomiDate, 5, 2) & "/" & Mid(strTorikomiDate, 7, 2) & "　" & Mid(strTorikomiDate, 9, 2) & ":" & Mid(strTorikomiDate, 11, 2) & ":" & Mid(strTorikomiDate, 13, 2)
-            Else
-                strTorikomiDate = strTorikomiDate
             End If
             GridView.Item(3, intRec - 1).Value = strTorikomiDate
 

@@ -169,9 +169,6 @@ Namespace Global.System.Data.OleDb
     Public Class OleDbDataAdapter
         Private ReadOnly mCommand As OleDbCommand
 
-        Public Sub New()
-        End Sub
-
         Public Sub New(ByVal cmd As OleDbCommand)
             mCommand = cmd
         End Sub
