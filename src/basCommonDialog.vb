@@ -99,9 +99,9 @@ Module basCommonDialog
 		''' <summary>
 		''' Field order left, top, right, bottom must match the Win32 RECT that GetWindowRect fills.
 		''' </summary>
-		Dim Left_Renamed As Integer ' specifies the x-coordinate of the upper-left corner of the rectangle.
+		Dim Left As Integer ' specifies the x-coordinate of the upper-left corner of the rectangle.
 		Dim Top As Integer ' specifies the y-coordinate of the upper-left corner of the rectangle.
-		Dim Right_Renamed As Integer ' specifies the x-coordinate of the lower-right corner of the rectangle.
+		Dim Right As Integer ' specifies the x-coordinate of the lower-right corner of the rectangle.
 		Dim Bottom As Integer ' specifies the y-coordinate of the lower-right corner of the rectangle.
 	End Structure
 	
@@ -296,7 +296,6 @@ Module basCommonDialog
 		Else
 			If Not blHook Then
 				ofn.flags = OFS_FILE_OPEN_FLAGS
-				ofn.flags = OFS_FILE_OPEN_FLAGS
 			Else
 				ofn.flags = OFS_FILE_OPEN_FLAGS Or OFN_ENABLEHOOK
 				ofn.fnHook = FARPROC(Marshal.GetFunctionPointerForDelegate(m_HookProc).ToInt32())
@@ -428,7 +427,7 @@ Module basCommonDialog
 							' calculate the upper left corner of winSaveDialogBox based
 							' only on the difference between the size of the
 							' dialog and the size of the screen
-							deltaW = dlgWinRect.Right_Renamed - dlgWinRect.Left_Renamed
+							deltaW = dlgWinRect.Right - dlgWinRect.Left
 							deltaH = dlgWinRect.Bottom - dlgWinRect.Top
 							wdc = GetDC(GetDesktopWindow())
 							
@@ -446,7 +445,7 @@ Module basCommonDialog
 							OFNHookProc = 1 ' Required to inform the system not to call the system to
 							' initialize the position
 						Case 2 ' Set to a specified value. Values must be set for the
-							deltaW = dlgWinRect.Right_Renamed - dlgWinRect.Left_Renamed
+							deltaW = dlgWinRect.Right - dlgWinRect.Left
 							deltaH = dlgWinRect.Bottom - dlgWinRect.Top
 							' Position
 							xpos = m_DialogPositionLeft
